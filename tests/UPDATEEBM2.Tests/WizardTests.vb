@@ -70,14 +70,134 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub U8_UpdateFormListsTheDatabasesAndShowsTheProgramFolder()
-        MakeDatabase(Make("One.mdb"))
+    Public Sub U3_CompleteUpdateRunsTheScriptOnEachDatabase()
+        Dim databases As String() = {MainDatabase("One.mdb"), MainDatabase("Two.mdb")}
+        MakeReportDatabase()
+        MakeUpdate("UpdateScript.text", "Update")
+        Dim errors As String() = Nothing
+        Dim closed As Boolean
+        Dim messages As List(Of String) = Run(
+            Sub()
+                Dim form As frmUpdateOnline = Global.UPDATEEBM2.My.MyProject.Forms.frmUpdateOnline
+                form.Show()
+                Click(form, "btnNewUpdate")
+                errors = Items(form.lstException)
+                closed = form.IsDisposed
+            End Sub)
+        For Each database As String In databases
+            AssertUpdated(database)
+        Next
+        Assert.Equal(0L, Query(ReportDb, "Select count(*) From Customers"))
+        Assert.Contains(" M-Db SQLST Insert into NoSuchTable(ID)  Values (1)", errors)
+        Assert.Contains(" R-Db SQLST Insert into ItemMaster(ID)  Values (7)", errors)
+        Assert.DoesNotContain(" M-Db SQLST Insert into ItemMaster(ID)  Values (7)", errors)
+        Assert.Equal("read me", File.ReadAllText(IO.Path.Combine(AppDir, "Target", "readme.txt")))
+        Assert.Equal("guide", File.ReadAllText(IO.Path.Combine(AppDir, "Target", "Docs", "guide.txt")))
+        Assert.Equal("new program", File.ReadAllText(IO.Path.Combine(AppDir, "EBMInventory.exe")))
+        Assert.Equal({"Data and Application update Completed Successfully."}, messages)
+        Assert.True(closed)
+    End Sub
+
+    <Fact>
+    Public Sub U4_VersionUpdateRunsTheVersionScript()
+        Dim database As String = MainDatabase("One.mdb")
+        MakeReportDatabase()
+        WriteScript(Make("Script2.147.Text"), Steps(0))
+        Dim messages As List(Of String) = Run(
+            Sub()
+                Dim form As frmUpdateOnline = Global.UPDATEEBM2.My.MyProject.Forms.frmUpdateOnline
+                form.Show()
+                Find(Of ComboBox)(form, "cmbUpdateType").Text = "2.147"
+                Click(form, "btnNewUpdate")
+            End Sub)
+        Assert.Equal(0L, Query(database, "Select count(*) From Customers"))
+        Assert.Equal(147L, Query(database, "Select MinorVersionNo From versioninfo"))
+        Assert.Equal({"Only Data update completed Successfully."}, messages)
+    End Sub
+
+    <Fact>
+    Public Sub U5_UpdatedDatabaseIsSkippedOnNoAndReverifiedOnYes()
+        Dim database As String = MainDatabase("One.mdb")
+        Query(database, "Create Table versioninfo(Companyid int,MajorVersionNo smallint,MinorVersionNO smallint)")
+        Query(database, "Insert into versioninfo Values(0,2,147)")
+        MakeReportDatabase()
+        WriteScript(Make("UpdateScript.text"), Steps(0), Steps(1))
+        Dim update As Action = Sub() Click(Global.UPDATEEBM2.My.MyProject.Forms.frmUpdateOnline, "btnNewUpdate")
+        Dim messages As List(Of String) = Run(update, "No")
+        Assert.Equal({"You have already updated database. Reverify its structure?", "Only Data update completed Successfully."}, messages)
+        Assert.Equal(0L, Query(database, "Select count(*) From sqlite_master Where name='Customers'"))
+
+        Query(database, "Create Table Customers(ID int)")
+        messages = Run(update, "Yes")
+        Assert.Equal("You have already updated database. Reverify its structure?", messages(0))
+        Assert.Equal("", Query(database, "Select Remarks From ItemMaster"))
+        Assert.Equal(147L, Query(database, "Select MinorVersionNo From versioninfo"))
+    End Sub
+
+    <Fact>
+    Public Sub U6_MissingReportDatabaseStopsTheUpdateWithTheError()
+        Assert.False(File.Exists(ReportDb))
+        Dim database As String = MainDatabase("One.mdb")
+        WriteScript(Make("UpdateScript.text"), Steps(0))
+        Dim closed As Boolean
+        Dim messages As List(Of String) = Run(
+            Sub()
+                Dim form As frmUpdateOnline = Global.UPDATEEBM2.My.MyProject.Forms.frmUpdateOnline
+                Click(form, "btnNewUpdate")
+                closed = form.IsDisposed
+            End Sub)
+        Assert.Single(messages)
+        Assert.Matches("^-?\d+ .+  Block:\d+$", messages(0))
+        Assert.True(closed)
+        Assert.Equal(0L, Query(database, "Select count(*) From sqlite_master Where name='versioninfo'"))
+    End Sub
+
+    <Fact>
+    Public Sub U7_NewUpdateFormUpdatesAndCopiesTheProgramFromFiles()
+        Dim database As String = MainDatabase("One.mdb")
+        MakeReportDatabase()
+        MakeUpdate("UpdateScript.text", "Files")
+        Dim closed As Boolean
+        Run(Sub()
+                Dim form As frmNewUpdate = Global.UPDATEEBM2.My.MyProject.Forms.frmNewUpdate
+                form.Show()
+                Assert.Equal({"One.mdb"}, Items(Find(Of ListBox)(form, "lstDetectedDatabases")))
+                Click(form, "btnNewUpdate")
+                closed = form.IsDisposed
+            End Sub)
+        AssertUpdated(database)
+        Assert.Equal("new program", File.ReadAllText(IO.Path.Combine(AppDir, "EBMInventory.exe")))
+        Assert.True(closed)
+    End Sub
+
+    <Fact>
+    Public Sub U8_UpdateFormRunsNewUpdateAndAutoUpdate()
+        Dim database As String = MainDatabase("One.mdb")
+        MakeReportDatabase()
+        WriteScript(Make("UpdateScript.text"), Steps)
         Run(Sub()
                 Dim form As frmUpdate = Global.UPDATEEBM2.My.MyProject.Forms.frmUpdate
                 form.Show()
                 Assert.Equal(AppDir, form.TextBox1.Text)
                 Assert.Equal({"One.mdb"}, Items(form.ListBox1))
+                Click(form, "btnNewUpdate")
+                Assert.Equal(3, form.lstException.Items.Count)
+                form.lstException.SelectedIndex = 0
+                Assert.Equal("3", form.lblTotalErrors.Text)
                 form.Close()
             End Sub)
+        AssertUpdated(database)
+
+        Dim folder As String = Make("Installed")
+        Directory.CreateDirectory(folder)
+        Dim library As String = MainDatabase("CD Libralary.mdb", folder)
+        Dim keyExisted As Boolean = Registry.LocalMachine.OpenSubKey("Software\ess") IsNot Nothing
+        Registry.LocalMachine.CreateSubKey(KeyPath).SetValue("AppPath", folder)
+        Try
+            Run(Sub() Click(Global.UPDATEEBM2.My.MyProject.Forms.frmUpdate, "btnAutoUPdate"))
+        Finally
+            If keyExisted Then Registry.LocalMachine.DeleteSubKeyTree(KeyPath) Else Registry.LocalMachine.DeleteSubKeyTree("Software\ess")
+        End Try
+        AssertUpdated(library)
     End Sub
 End Class
