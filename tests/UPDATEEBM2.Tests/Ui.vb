@@ -3,7 +3,7 @@ Imports System.Threading
 Imports Mono.Data.Sqlite
 
 ' Runs the program's forms as a user would: on a thread of their own with a message loop, every
-' message box answered in turn (OK when no answer is left) and its text kept.
+' message box or dialog answered in turn (OK when no answer is left) and its text kept.
 Friend Module Ui
     Friend ReadOnly AppDir As String = UPDATEEBM2.My.MyProject.Application.Info.DirectoryPath
 
@@ -12,16 +12,19 @@ Friend Module Ui
         Dim failure As Exception = Nothing
         Dim thread As New Thread(
             Sub()
-                Dim answered As New HashSet(Of Form)
+                Dim waiting As New HashSet(Of Form)
                 Dim timer As New System.Windows.Forms.Timer With {.Interval = 50}
                 AddHandler timer.Tick,
                     Sub()
-                        For Each box As Form In Application.OpenForms
-                            If box.GetType().Name <> "MessageBoxForm" OrElse Not box.Modal OrElse box.InvokeRequired OrElse Not answered.Add(box) Then Continue For
-                            messages.Add(CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
+                        For Each box As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                            If Not {"MessageBoxForm", "DialogForm"}.Contains(box.GetType().Name) OrElse Not box.Modal OrElse box.InvokeRequired Then Continue For
+                            ' A box is answered on the tick after it shows, once its own loop runs.
+                            If waiting.Add(box) Then Continue For
+                            waiting.Remove(box)
+                            Dim text As FieldInfo = box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                            messages.Add(If(text Is Nothing, box.Text, CStr(text.GetValue(box))))
                             Dim answer As String = If(messages.Count <= answers.Length, answers(messages.Count - 1), "OK")
-                            box.BeginInvoke(New Action(Sub() box.Controls.OfType(Of Button)().First(Function(b) b.Text = answer).PerformClick()))
-                            Exit For
+                            box.Controls.OfType(Of Button)().First(Function(b) b.Text = answer).PerformClick()
                         Next
                     End Sub
                 timer.Start()

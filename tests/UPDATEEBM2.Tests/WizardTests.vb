@@ -70,6 +70,27 @@ Public Class WizardTests
     End Sub
 
     <Fact>
+    Public Sub U2_ChosenFolderReplacesBothLists()
+        MakeDatabase(Make("One.mdb"))
+        Dim folder As String = Make("Chosen")
+        Directory.CreateDirectory(folder)
+        MakeDatabase(Path.Combine(folder, "Other.mdb"))
+        Dim messages As List(Of String) = Run(
+            Sub()
+                Dim form As frmUpdateOnline = Global.UPDATEEBM2.My.MyProject.Forms.frmUpdateOnline
+                form.Show()
+                Raise(form.Label2, "OnClick", EventArgs.Empty)
+                Assert.Equal({"One.mdb"}, Items(form.lstDetectedDatabases))
+                form.FD1.SelectedPath = folder
+                Raise(form.Label2, "OnClick", EventArgs.Empty)
+                Assert.Equal({"Other.mdb"}, Items(form.lstDetectedDatabases))
+                Assert.Equal({"Other.mdb"}, Items(form.ListBox1))
+                form.Close()
+            End Sub, "Cancel", "OK")
+        Assert.Equal(2, messages.Count)
+    End Sub
+
+    <Fact>
     Public Sub U3_CompleteUpdateRunsTheScriptOnEachDatabase()
         Dim databases As String() = {MainDatabase("One.mdb"), MainDatabase("Two.mdb")}
         MakeReportDatabase()
