@@ -36,8 +36,9 @@ Friend Module Ui
                 timer.Dispose()
             End Sub)
         thread.SetApartmentState(ApartmentState.STA)
+        thread.IsBackground = True
         thread.Start()
-        If Not thread.Join(120000) Then Throw New TimeoutException("The form did not finish")
+        If Not thread.Join(60000) Then Throw New TimeoutException("The form did not finish")
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
         Return messages
     End Function
