@@ -11,7 +11,6 @@ Namespace Global.Scripting
         End Function
 
         Public Sub CreateFolder(ByVal Path As String)
-            If IO.Directory.Exists(Path) Then Throw New IO.IOException("File already exists")
             IO.Directory.CreateDirectory(Path)
         End Sub
 
@@ -31,8 +30,6 @@ Namespace Global.Scripting
         End Sub
 
         Public Sub DeleteFile(ByVal FileSpec As String, Optional ByVal Force As Boolean = False)
-            If Not IO.File.Exists(FileSpec) Then Throw New IO.FileNotFoundException("File not found", FileSpec)
-            If Force Then IO.File.SetAttributes(FileSpec, IO.FileAttributes.Normal)
             IO.File.Delete(FileSpec)
         End Sub
 
