@@ -22,10 +22,10 @@ Public Class EditorTests
     End Property
 
     Private Shared Function OpenEditor() As CreateUpdateScript
-        Dim update As frmUpdate = Global.UPDATEEBM2.My.MyProject.Forms.frmUpdate
+        Dim update As frmUpdate = Program.frmUpdate
         update.Show()
         update.btnCreateUpdateScript.PerformClick()
-        Return Global.UPDATEEBM2.My.MyProject.Forms.CreateUpdateScript
+        Return Program.CreateUpdateScript
     End Function
 
     Private Shared Function OpenVersion() As CreateUpdateScript

@@ -7,6 +7,13 @@ Imports Mono.Data.Sqlite
 Friend Module Ui
     Friend ReadOnly AppDir As String = UPDATEEBM2.My.MyProject.Application.Info.DirectoryPath
 
+    ' The program's default forms, as its start and Module1 use them; each thread has its own.
+    Friend ReadOnly Property Program As UPDATEEBM2.My.MyProject.MyForms
+        Get
+            Return UPDATEEBM2.My.MyProject.Forms
+        End Get
+    End Property
+
     Friend Function Run(ByVal action As Action, ByVal ParamArray answers() As String) As List(Of String)
         Dim messages As New List(Of String)
         Dim failure As Exception = Nothing
@@ -72,10 +79,6 @@ Friend Module Ui
     Friend Sub Raise(ByVal control As Control, ByVal onEvent As String, ByVal e As EventArgs)
         control.GetType().GetMethod(onEvent, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(control, {e})
     End Sub
-
-    Friend Function Find(Of T As Control)(ByVal form As Form, ByVal name As String) As T
-        Return CType(form.Controls.Find(name, True)(0), T)
-    End Function
 
     Friend Function Items(ByVal list As ListBox) As String()
         Return list.Items.Cast(Of Object)().Select(Function(o) CStr(o)).ToArray()

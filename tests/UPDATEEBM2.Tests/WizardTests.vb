@@ -47,22 +47,21 @@ Public Class WizardTests
         Assert.Equal(1L, Query(database, "Select count(*) From ItemMaster Where ID=7"))
     End Sub
 
-    Private Shared Function Click(ByVal form As Form, ByVal button As String) As Form
+    Private Shared Sub Click(ByVal form As Form, ByVal button As Button)
         form.Show()
-        Find(Of Button)(form, button).PerformClick()
-        Return form
-    End Function
+        button.PerformClick()
+    End Sub
 
     <Fact>
     Public Sub U1_WizardListsTheDatabasesBesideTheProgram()
         MakeDatabase(Make("One.mdb"))
         MakeDatabase(Make("Two.mdb"))
         Run(Sub()
-                Dim form As frmUpdateOnline = Global.UPDATEEBM2.My.MyProject.Forms.frmUpdateOnline
+                Dim form As frmUpdateOnline = Program.frmUpdateOnline
                 form.Show()
-                Assert.Equal({"One.mdb", "Two.mdb"}, Items(Find(Of ListBox)(form, "lstDetectedDatabases")).OrderBy(Function(n) n).ToArray())
-                Assert.EndsWith("V 2.147", Find(Of Label)(form, "Label4").Text)
-                Dim types As ComboBox = Find(Of ComboBox)(form, "cmbUpdateType")
+                Assert.Equal({"One.mdb", "Two.mdb"}, Items(form.lstDetectedDatabases).OrderBy(Function(n) n).ToArray())
+                Assert.EndsWith("V 2.147", form.Label4.Text)
+                Dim types As ComboBox = form.cmbUpdateType
                 Assert.Equal({"Complete", "2.147"}, types.Items.Cast(Of String)().ToArray())
                 Assert.Equal("Complete", types.Text)
                 form.Close()
@@ -77,7 +76,7 @@ Public Class WizardTests
         MakeDatabase(Path.Combine(folder, "Other.mdb"))
         Dim messages As List(Of String) = Run(
             Sub()
-                Dim form As frmUpdateOnline = Global.UPDATEEBM2.My.MyProject.Forms.frmUpdateOnline
+                Dim form As frmUpdateOnline = Program.frmUpdateOnline
                 form.Show()
                 Raise(form.Label2, "OnClick", EventArgs.Empty)
                 Assert.Equal({"One.mdb"}, Items(form.lstDetectedDatabases))
@@ -99,9 +98,9 @@ Public Class WizardTests
         Dim closed As Boolean
         Dim messages As List(Of String) = Run(
             Sub()
-                Dim form As frmUpdateOnline = Global.UPDATEEBM2.My.MyProject.Forms.frmUpdateOnline
+                Dim form As frmUpdateOnline = Program.frmUpdateOnline
                 form.Show()
-                Click(form, "btnNewUpdate")
+                Click(form, form.btnNewUpdate)
                 errors = Items(form.lstException)
                 closed = form.IsDisposed
             End Sub)
@@ -126,10 +125,10 @@ Public Class WizardTests
         WriteScript(Make("Script2.147.Text"), Steps(0))
         Dim messages As List(Of String) = Run(
             Sub()
-                Dim form As frmUpdateOnline = Global.UPDATEEBM2.My.MyProject.Forms.frmUpdateOnline
+                Dim form As frmUpdateOnline = Program.frmUpdateOnline
                 form.Show()
-                Find(Of ComboBox)(form, "cmbUpdateType").Text = "2.147"
-                Click(form, "btnNewUpdate")
+                form.cmbUpdateType.Text = "2.147"
+                Click(form, form.btnNewUpdate)
             End Sub)
         Assert.Equal(0L, Query(database, "Select count(*) From Customers"))
         Assert.Equal(147L, Query(database, "Select MinorVersionNo From versioninfo"))
@@ -143,7 +142,7 @@ Public Class WizardTests
         Query(database, "Insert into versioninfo Values(0,2,147)")
         MakeReportDatabase()
         WriteScript(Make("UpdateScript.text"), Steps(0), Steps(1))
-        Dim update As Action = Sub() Click(Global.UPDATEEBM2.My.MyProject.Forms.frmUpdateOnline, "btnNewUpdate")
+        Dim update As Action = Sub() Click(Program.frmUpdateOnline, Program.frmUpdateOnline.btnNewUpdate)
         Dim messages As List(Of String) = Run(update, "No")
         Assert.Equal({"You have already updated database. Reverify its structure?", "Only Data update completed Successfully."}, messages)
         Assert.Equal(0L, Query(database, "Select count(*) From sqlite_master Where name='Customers'"))
@@ -163,8 +162,8 @@ Public Class WizardTests
         Dim closed As Boolean
         Dim messages As List(Of String) = Run(
             Sub()
-                Dim form As frmUpdateOnline = Global.UPDATEEBM2.My.MyProject.Forms.frmUpdateOnline
-                Click(form, "btnNewUpdate")
+                Dim form As frmUpdateOnline = Program.frmUpdateOnline
+                Click(form, form.btnNewUpdate)
                 closed = form.IsDisposed
             End Sub)
         Assert.Single(messages)
@@ -180,10 +179,10 @@ Public Class WizardTests
         MakeUpdate("UpdateScript.text", "Files")
         Dim closed As Boolean
         Run(Sub()
-                Dim form As frmNewUpdate = Global.UPDATEEBM2.My.MyProject.Forms.frmNewUpdate
+                Dim form As frmNewUpdate = Program.frmNewUpdate
                 form.Show()
-                Assert.Equal({"One.mdb"}, Items(Find(Of ListBox)(form, "lstDetectedDatabases")))
-                Click(form, "btnNewUpdate")
+                Assert.Equal({"One.mdb"}, Items(form.lstDetectedDatabases))
+                Click(form, form.btnNewUpdate)
                 closed = form.IsDisposed
             End Sub)
         AssertUpdated(database)
@@ -197,11 +196,11 @@ Public Class WizardTests
         MakeReportDatabase()
         WriteScript(Make("UpdateScript.text"), Steps)
         Run(Sub()
-                Dim form As frmUpdate = Global.UPDATEEBM2.My.MyProject.Forms.frmUpdate
+                Dim form As frmUpdate = Program.frmUpdate
                 form.Show()
                 Assert.Equal(AppDir, form.TextBox1.Text)
                 Assert.Equal({"One.mdb"}, Items(form.ListBox1))
-                Click(form, "btnNewUpdate")
+                Click(form, form.btnNewUpdate)
                 Assert.Equal(3, form.lstException.Items.Count)
                 form.lstException.SelectedIndex = 0
                 Assert.Equal("3", form.lblTotalErrors.Text)
@@ -215,7 +214,7 @@ Public Class WizardTests
         Dim keyExisted As Boolean = Registry.LocalMachine.OpenSubKey("Software\ess") IsNot Nothing
         Registry.LocalMachine.CreateSubKey(KeyPath).SetValue("AppPath", folder)
         Try
-            Run(Sub() Click(Global.UPDATEEBM2.My.MyProject.Forms.frmUpdate, "btnAutoUPdate"))
+            Run(Sub() Click(Program.frmUpdate, Program.frmUpdate.btnAutoUPdate))
         Finally
             If keyExisted Then Registry.LocalMachine.DeleteSubKeyTree(KeyPath) Else Registry.LocalMachine.DeleteSubKeyTree("Software\ess")
         End Try
