@@ -2,6 +2,7 @@
 ' throw NotImplementedException). Only the members that the program calls, handing on to
 ' Mono.Data.Sqlite: under it a .mdb file is a SQLite database. Being in the program's own source,
 ' these types win over the framework's of the same full name.
+Imports System.Text.RegularExpressions
 Imports Mono.Data.Sqlite
 
 Namespace Global.System.Data.OleDb
@@ -43,9 +44,7 @@ Namespace Global.System.Data.OleDb
 
         ' Jet's "Select TOP n ..." is SQLite's "Select ... LIMIT n".
         Friend Shared Function ToSqlite(ByVal sql As String) As String
-            Dim top As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(sql, "^\s*Select\s+TOP\s+(\d+)\s+(.*)$", Text.RegularExpressions.RegexOptions.IgnoreCase Or Text.RegularExpressions.RegexOptions.Singleline)
-            If top.Success Then Return "Select " & top.Groups(2).Value & " LIMIT " & top.Groups(1).Value
-            Return sql
+            Return Regex.Replace(sql, "^\s*Select\s+TOP\s+(\d+)\s+(.*)$", "Select $2 LIMIT $1", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
         End Function
     End Class
 
