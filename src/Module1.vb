@@ -10,8 +10,8 @@ Module Module1
     End Structure
     Public varBlock As Integer
     Public Function DoesTableExist(ByVal tblName As String, ByVal cnnStr As String) As Boolean
+        Dim cnn As New OleDb.OleDbConnection(cnnStr)
         Try
-            Dim cnn As New OleDb.OleDbConnection(cnnStr)
             cnn.Open()
             Dim schema As DataTable = cnn.GetSchema("Tables", New String() {Nothing, Nothing, tblName, Nothing})
             If schema.Rows.Count = 0 Then
@@ -23,12 +23,14 @@ Module Module1
             cnn.Close()
             cnn.Dispose()
         Catch ex As Exception
+            cnn.Dispose()
+            Throw
         End Try
     End Function
     Public Function DoesFieldExist(ByVal tblName As String, ByVal fldName As String, ByVal cnnStr As String) As Boolean
+        Dim cnn As New OleDb.OleDbConnection(cnnStr)
         Try
             varBlock = 16
-            Dim cnn As New OleDb.OleDbConnection(cnnStr)
             cnn.Open()
             Dim dt As New DataTable
             varBlock = 17
@@ -47,6 +49,8 @@ Module Module1
             cnn.Close()
             cnn.Dispose()
         Catch ex As Exception
+            cnn.Dispose()
+            Throw
         End Try
     End Function
     Public Sub UPdateDatabasebyPath(ByVal varPath As String, ByVal lstException As ListBox, ByVal varprogressbar As System.Windows.Forms.ProgressBar, ByVal varupdateType As String)
@@ -97,6 +101,7 @@ Module Module1
                     If intWantToUpdate = MsgBoxResult.No Then
                         cnn.Close()
                         cnn.Dispose()
+                        cnnReport.Close()
                         drver.Close()
                         varBlock = 15
                         varprogressbar.Value = varprogressbar.Maximum
@@ -287,6 +292,7 @@ Module Module1
         End While
         cnn.Close()
         cnn.Dispose()
+        cnnReport.Close()
         drver.Close()
         varBlock = 15
         varprogressbar.Value = varprogressbar.Maximum

@@ -220,4 +220,12 @@ Public Class WizardTests
         End Try
         AssertUpdated(library)
     End Sub
+
+    ' A check that cannot be made fails the update, rather than answering "missing".
+    <Fact>
+    Public Sub U3_ExistenceChecksThatFailAreNotAnsweredNo()
+        Dim database As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & MainDatabase("One.mdb")
+        Assert.ThrowsAny(Of Exception)(Function() Module1.DoesFieldExist("NoSuchTable", "ID", database))
+        Assert.ThrowsAny(Of Exception)(Function() Module1.DoesTableExist("ItemMaster", database.Replace("One.mdb", "Missing.mdb")))
+    End Sub
 End Class
