@@ -15,7 +15,7 @@ Public Class CreateUpdateScript
     ''' </summary>
     Private Sub CreateCurrentVersionScriptOnly()
         Dim FSO As New Scripting.FileSystemObject
-        On Error Resume Next
+        On Error GoTo lblError
         Dim varsrno, varversionno As Integer
         Dim varfilename As Long
         Dim varrec As UpdateParameter
@@ -35,8 +35,9 @@ Public Class CreateUpdateScript
         ' This writes Script<version>.text, separate from UpdateScript.text, which the edit screen
         ' uses.
         filename = My.Application.Info.DirectoryPath & "\UpdateInfo\" & cmbVersionNo.Text & "\Script" & cmbVersionNo.Text & ".text"
-        ' Opening in Random mode keeps the existing content, so records past the last one written
-        ' here remain in the file.
+        ' Opening in Random mode keeps the existing content, so the old file is deleted first and
+        ' no record past the last one written here remains.
+        If FSO.FileExists(filename) Then FSO.DeleteFile(filename)
         FileOpen(1, filename, OpenMode.Random)
         Dim Database, SourcePath, DestinationPath, SrcFileName As String
         Database = My.Application.Info.DirectoryPath & "\Structure DB\StructureDB.mdb"
@@ -93,8 +94,13 @@ Public Class CreateUpdateScript
 
 
         FileClose(1)
+        Con.Close()
         MsgBox(varfilename)
-
+        Exit Sub
+lblError:
+        MsgBox(Err.Number & " " & Err.Description)
+        FileClose(1)
+        If Con IsNot Nothing Then Con.Close()
     End Sub
     Private Sub FillTablesListForAlterTable()
         txtParameter1.Items.Add("ItemMaster")
@@ -138,7 +144,7 @@ Public Class CreateUpdateScript
         txtParameter1.Items.Add("SalaryTemp")
         txtParameter1.Items.Add("WorkersMuster")
         txtParameter1.Items.Add("IncentivesDeductions")
-        txtParameter1.Items.Add(" MemoMaster")
+        txtParameter1.Items.Add("MemoMaster")
         txtParameter1.Items.Add("AutoBackupMaster")
         txtParameter1.Items.Add("UsersMaster")
     End Sub
@@ -355,9 +361,9 @@ Public Class CreateUpdateScript
                 count2 = 1
                 While Not EOF(1)
                     FileGet(1, varrec, count2)
-                    ' Matching uses the stored srno, not the record position, and txtSrNo must
-                    ' hold a number for CInt.
-                    If varrec.srno = CInt(txtSrNo.Text) Then
+                    ' Matching uses the stored srno, not the record position; a serial that is
+                    ' empty or not a number is 0 and matches no step.
+                    If varrec.srno = Val(txtSrNo.Text) Then
                     Else
                         ' Kept records are renumbered from 1 with no gap. Deleting 2 from 1..4
                         ' turns the old 3 and 4 into 2 and 3.
@@ -404,7 +410,7 @@ Public Class CreateUpdateScript
     ''' </summary>
     Private Sub BtnCreateFromDB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCreateFromDB.Click
         Dim FSO As New Scripting.FileSystemObject
-        On Error Resume Next
+        On Error GoTo lblError
         Dim varsrno, varversionno As Integer
         Dim varfilename As Long
         Dim varrec As UpdateParameter
@@ -415,7 +421,7 @@ Public Class CreateUpdateScript
         Dim varlen As Integer
         varlen = Len(cmbVersionNo.Text)
         If varlen > 2 Then
-            varversionno = Val(Mid(2, cmbVersionNo.Text))
+            varversionno = Val(Mid(cmbVersionNo.Text, 3))
         End If
         FileSystem.FreeFile()
 
@@ -424,6 +430,7 @@ Public Class CreateUpdateScript
         Filesfilename = My.Application.Info.DirectoryPath & "\UpdateInfo\" & cmbVersionNo.Text & "\UpdateFiles.text"
         filename = My.Application.Info.DirectoryPath & "\UpdateInfo\" & cmbVersionNo.Text & "\Script" & cmbVersionNo.Text & ".text"
         filename2 = My.Application.Info.DirectoryPath & "\UpdateInfo\" & cmbVersionNo.Text & "\Files" & cmbVersionNo.Text & ".text"
+        If FSO.FileExists(UpdateScriptFileName) Then FSO.DeleteFile(UpdateScriptFileName)
         FileOpen(1, UpdateScriptFileName, OpenMode.Random)
         Dim Database, SourcePath, DestinationPath, SrcFileName As String
         Database = My.Application.Info.DirectoryPath & "\Structure DB\StructureDB.mdb"
@@ -533,6 +540,7 @@ Public Class CreateUpdateScript
         ' The files list reuses file number 1, so the script file must be closed before it is
         ' opened.
         FileClose(1)
+        If FSO.FileExists(Filesfilename) Then FSO.DeleteFile(Filesfilename)
         FileOpen(1, Filesfilename, OpenMode.Random)
 
 
@@ -559,8 +567,13 @@ Public Class CreateUpdateScript
         ' CreateCurrentVersionScriptOnly also opens file number 1, so it must run only after this
         ' close.
         FileClose(1)
+        Con.Close()
         MsgBox(varfilename)
         CreateCurrentVersionScriptOnly()
-
+        Exit Sub
+lblError:
+        MsgBox(Err.Number & " " & Err.Description)
+        FileClose(1)
+        If Con IsNot Nothing Then Con.Close()
     End Sub
 End Class

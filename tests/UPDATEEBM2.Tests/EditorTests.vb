@@ -90,12 +90,15 @@ Public Class EditorTests
         Dim messages As List(Of String) = Run(
             Sub()
                 Dim editor As CreateUpdateScript = OpenVersion()
+                ' An empty serial deletes nothing and leaves no file open.
+                editor.txtSrNo.Text = ""
+                Raise(editor.cmbOperation, "OnKeyDown", New KeyEventArgs(Keys.F8))
                 editor.txtSrNo.Text = "2"
                 Raise(editor.cmbOperation, "OnKeyDown", New KeyEventArgs(Keys.F8))
                 Assert.StartsWith("1 Sql Statement Step1", editor.rtfUpdateScriptDetails.Text)
                 Assert.Contains("2 Sql Statement Step3", editor.rtfUpdateScriptDetails.Text)
-            End Sub, "Yes")
-        Assert.Equal({"Are you sure Do you want to delete"}, messages)
+            End Sub, "Yes", "Yes")
+        Assert.Equal({"Are you sure Do you want to delete", "Are you sure Do you want to delete"}, messages)
         Assert.Equal({"1|Sql Statement|Step1|b|c", "2|Sql Statement|Step3|b|c", "3|Sql Statement|Step4|b|c"}, ReadScript(Script))
     End Sub
 
@@ -125,13 +128,16 @@ Public Class EditorTests
     <Fact>
     Public Sub E8_CreateFromStructureDatabaseWritesTheThreeScripts()
         Dim longScript As String = "Update ItemMaster Set Remarks='checked' Where ID>0"
-        Dim database As String = Path.Combine(Make("Structure DB"), "StructureDB.mdb")
-        Directory.CreateDirectory(Path.GetDirectoryName(database))
+        Dim database As String = Make(Path.Combine("Structure DB", "StructureDB.mdb"))
         MakeDatabase(database, File.ReadAllText(Path.Combine(AppDir, "Structure DB", "StructureDB.sql")),
                      "Insert into PreScriptMaster Values('Delete From Temp'), ('Create Index A on B(C)')",
                      "Insert into TablesMaster Values('Customers', '(ID int)', 146), ('Suppliers', '(ID int)', 147)",
                      "Insert into FieldsMaster Values(2, 'Customers', 'Phone', 'varchar(20)', 147), (1, 'Customers', 'Name', 'varchar(30)', 146)",
                      "Insert into PostScriptMaster Values('" & longScript.Replace("'", "''") & "', '\Update\a.rpt', '\Reports'), ('', '\Update\b.rpt', '\Reports')")
+        ' Older, longer files: the rebuild leaves none of their records.
+        WriteSteps(9)
+        WriteScript(Path.Combine(folder, "UpdateFiles.text"), {"Update Files", "a", "b", " "}, {"Update Files", "a", "b", " "}, {"Update Files", "a", "b", " "})
+        WriteScript(Path.Combine(folder, "Script" & Version & ".text"), {"Create Table", "a", "b", " "}, {"Create Table", "a", "b", " "}, {"Create Table", "a", "b", " "})
         Run(Sub()
                 Dim editor As CreateUpdateScript = OpenVersion()
                 editor.BtnCreateFromDB.PerformClick()
@@ -147,5 +153,19 @@ Public Class EditorTests
         Assert.Equal({16, 16}, {parts(2).Length, parts(3).Length})
         Assert.Equal({"1|Update Files|\Update\a.rpt|\Reports| ", "2|Update Files|\Update\b.rpt|\Reports| "}, ReadScript(Path.Combine(folder, "UpdateFiles.text")))
         Assert.Equal({"1|Create Table|Suppliers|(ID int)| ", "2|Alter Table|Customers|Phone|varchar(20)"}, ReadScript(Path.Combine(folder, "Script" & Version & ".text")))
+    End Sub
+
+    <Fact>
+    Public Sub E8_AFailedRebuildShowsTheError()
+        Dim database As String = Make(Path.Combine("Structure DB", "StructureDB.mdb"))
+        Dim rebuild As Action = Sub() OpenVersion().BtnCreateFromDB.PerformClick()
+        ' No structure database: the rebuild stops at once with the error.
+        Assert.Matches("^-?\d+ \S", Assert.Single(Run(rebuild)))
+        ' One without the version columns: the whole script is written, the version script fails.
+        MakeDatabase(database, File.ReadAllText(Path.Combine(AppDir, "Structure DB", "StructureDB.sql")), "Alter Table TablesMaster Rename Column version To release")
+        Dim messages As List(Of String) = Run(rebuild)
+        Assert.Equal(2, messages.Count)
+        Assert.Matches("^-?\d+ \S", messages(1))
+        Assert.Contains("version", messages(1))
     End Sub
 End Class
