@@ -36,6 +36,7 @@ Public Class frmNewUpdate
             Dim regkey As Microsoft.Win32.RegistryKey
             regkey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\ess\Easy Business Manager 2")
             varAppPath = regkey.GetValue("AppPath", varScriptErrorMsg)
+            regkey.Close()
         Catch ex As Exception
 
         End Try

@@ -38,6 +38,7 @@ Public Class frmUpdate
         Try
             RKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\ess\Easy Business Manager 2")
             varPath = RKey.GetValue("AppPath", varregistered)
+            RKey.Close()
         Catch eq As Exception
 
         End Try
@@ -53,7 +54,7 @@ Public Class frmUpdate
         For Each fileinfo1 In filesArray
             Me.ListBox1.Items.Add(fileinfo1.Name)
         Next
-        lblAutoDBPath.Text = varPath & "\CD Libralary.mdb"
+        lblAutoDBPath.Text = fldrpath & "\CD Libralary.mdb"
     End Sub
     Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
         Dim varSql As String
@@ -81,7 +82,7 @@ Public Class frmUpdate
         mconn2.Open()
         Dim varFilePath As String
         For p = 1 To ListBox1.Items.Count
-            varScriptErrorMsg = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & My.Application.Info.DirectoryPath & "\"
+            varScriptErrorMsg = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & fldrpath & "\"
             varScriptErrorMsg = varScriptErrorMsg & ListBox1.Items.Item(p - 1)
             varScriptErrorMsg = varScriptErrorMsg & ";Jet OLEDB:Database Password=YOUR_DB_PASSWORD;"
 
@@ -271,7 +272,7 @@ Public Class frmUpdate
                             Next
                         End If
                     End If
-                Else
+                ElseIf varMaxMajor < rvar("MajorVersionNo") Then
                     MsgBox("You have latest version availble.")
                 End If
 
@@ -280,6 +281,7 @@ Public Class frmUpdate
             ecommand.Dispose()
             rvar.Close()
         Next
+        mconn2.Close()
         ProgressBar1.Value = ProgressBar1.Maximum
     End Sub
 

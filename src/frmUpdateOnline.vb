@@ -43,6 +43,7 @@ Public Class frmUpdateOnline
         Try
             key = Registry.LocalMachine.OpenSubKey("Software\ess\Easy Business Manager 2")
             var_App_Path = key.GetValue("AppPath", var_defaultstring)
+            key.Close()
         Catch ex As Exception
 
         End Try
