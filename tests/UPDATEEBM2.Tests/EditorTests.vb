@@ -135,9 +135,10 @@ Public Class EditorTests
                      "Insert into FieldsMaster Values(2, 'Customers', 'Phone', 'varchar(20)', 147), (1, 'Customers', 'Name', 'varchar(30)', 146)",
                      "Insert into PostScriptMaster Values('" & longScript.Replace("'", "''") & "', '\Update\a.rpt', '\Reports'), ('', '\Update\b.rpt', '\Reports')")
         ' Older, longer files: the rebuild leaves none of their records.
+        Dim old As String() = {"Sql Statement", "a", "b", "c"}
         WriteSteps(9)
-        WriteScript(Path.Combine(folder, "UpdateFiles.text"), {"Update Files", "a", "b", " "}, {"Update Files", "a", "b", " "}, {"Update Files", "a", "b", " "})
-        WriteScript(Path.Combine(folder, "Script" & Version & ".text"), {"Create Table", "a", "b", " "}, {"Create Table", "a", "b", " "}, {"Create Table", "a", "b", " "})
+        WriteScript(Path.Combine(folder, "UpdateFiles.text"), old, old, old)
+        WriteScript(Path.Combine(folder, "Script" & Version & ".text"), old, old, old)
         Run(Sub()
                 Dim editor As CreateUpdateScript = OpenVersion()
                 editor.BtnCreateFromDB.PerformClick()
