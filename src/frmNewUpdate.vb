@@ -28,7 +28,7 @@ Public Class frmNewUpdate
         Return True
     End Function
    
-    Private Sub frmUpdate_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmNewUpdate_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim varScriptErrorMsg As String = ""
         Dim Fso As IO.FileInfo
         Dim varAppPath As String

@@ -35,7 +35,7 @@ Public Class frmUpdateOnline
     End Function
 
     Dim fldrpath As String
-    Private Sub frmUpdate_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmUpdateOnline_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim key As RegistryKey
         Dim var_defaultstring As String
         Dim var_App_Path As String
