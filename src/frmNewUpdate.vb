@@ -29,13 +29,13 @@ Public Class frmNewUpdate
     End Function
    
     Private Sub frmNewUpdate_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim varScriptErrorMsg As String = ""
-        Dim Fso As IO.FileInfo
+        Dim varDefaultPath As String = ""
+        Dim fi As IO.FileInfo
         Dim varAppPath As String
         Try
             Dim regkey As Microsoft.Win32.RegistryKey
             regkey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\ess\Easy Business Manager 2")
-            varAppPath = regkey.GetValue("AppPath", varScriptErrorMsg)
+            varAppPath = regkey.GetValue("AppPath", varDefaultPath)
             regkey.Close()
         Catch ex As Exception
 
@@ -52,9 +52,9 @@ Public Class frmNewUpdate
         Dim di As IO.DirectoryInfo = New IO.DirectoryInfo(fldrpath)
         Dim aryFi As IO.FileInfo() = di.GetFiles("*.mdb")
 
-        For Each Fso In aryFi
-            ListBox1.Items.Add(Fso.Name)
-            lstDetectedDatabases.Items.Add(Fso.Name)
+        For Each fi In aryFi
+            ListBox1.Items.Add(fi.Name)
+            lstDetectedDatabases.Items.Add(fi.Name)
         Next   
         lblAutoDBPath.Text = varAppPath & "\CD Libralary.mdb"
         Label4.Text = "Welcome To Update wizard of Easy Business Manager 2 V" & GetCurrentVersionInfoFromServer()
@@ -74,21 +74,21 @@ Public Class frmNewUpdate
 
     Private Sub btnNewUpdate_Click(sender As Object, e As EventArgs) Handles btnNewUpdate.Click
         Dim FSO As New Scripting.FileSystemObject
-        Dim varFilePath2 As String
-        Dim varFilePath As String
-        Dim varNewBDPath As String
+        Dim varDestPath As String
+        Dim varSourcePath As String
+        Dim varNewDBPath As String
 
         ' ListBox1 is hidden but holds the same file names as lstDetectedDatabases, so it decides
         ' which databases get updated; its items are zero-based, hence the minus one.
-        For varCounetr As Short = 1 To ListBox1.Items.Count Step 1
-            varNewBDPath = fldrpath & "\" & ListBox1.Items(varCounetr - 1)
-            UPdateDatabasebyPath(varNewBDPath, lstException, ProgressBar1, "Complete")
+        For varCounter As Short = 1 To ListBox1.Items.Count Step 1
+            varNewDBPath = fldrpath & "\" & ListBox1.Items(varCounter - 1)
+            UPdateDatabasebyPath(varNewDBPath, lstException, ProgressBar1, "Complete")
         Next
-        varFilePath = My.Application.Info.DirectoryPath() & "\Files\EBMInventory.exe"
-        varFilePath2 = fldrpath & "\EBMInventory.exe"
+        varSourcePath = My.Application.Info.DirectoryPath() & "\Files\EBMInventory.exe"
+        varDestPath = fldrpath & "\EBMInventory.exe"
         ' Runs only after every listed database has been passed to the update; True overwrites an
         ' existing executable.
-        FSO.CopyFile(varFilePath, varFilePath2, True)
+        FSO.CopyFile(varSourcePath, varDestPath, True)
         Me.Close()
 
     End Sub
