@@ -307,15 +307,15 @@ Public Class frmUpdate
 
 
         Dim varDbPath As String
-        Dim varTotalFile As Short
         Dim varFileCounter As Short
+        Dim varTotalFile As Short
 
-        varFileCounter = Me.ListBox1.Items.Count
-        varTotalFile = 1
-        Do While varTotalFile <= varFileCounter
-            varDbPath = fldrpath & "\" & ListBox1.Items.Item(varTotalFile - 1)
+        varTotalFile = Me.ListBox1.Items.Count
+        varFileCounter = 1
+        Do While varFileCounter <= varTotalFile
+            varDbPath = fldrpath & "\" & ListBox1.Items.Item(varFileCounter - 1)
             UPdateDatabasebyPath(varDbPath, lstException, ProgressBar1, "Complete")
-            varTotalFile = varTotalFile + 1
+            varFileCounter = varFileCounter + 1
         Loop
     End Sub
 End Class
