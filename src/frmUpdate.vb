@@ -1,5 +1,5 @@
 Public Class frmUpdate
-    Dim varScriptErrorMsg As String
+    Dim varConnectionString As String
     Private Function ExecuteScriptFile(ByVal varScriptPath As String) As Boolean
 
         Dim varSql As String
@@ -23,7 +23,7 @@ Public Class frmUpdate
             p1 = p1 + 1
         Loop
         FileClose(1)
-        varScriptErrorMsg = ""
+        varConnectionString = ""
         Return True
 
     End Function
@@ -66,28 +66,28 @@ Public Class frmUpdate
         Dim varEOF As Boolean
         Dim varMaxVersionNo, VarDbVersioNo, varDbVerNo, varServerVeno As String
         Dim varMaxMajor, varServerMajor, varCntr As Short
-        varScriptErrorMsg = ""
+        varConnectionString = ""
         varMaxVersionNo = GetCurrentVersionInfoFromServer()
         varMaxMajor = Val(Mid(varMaxVersionNo, 1, 2))
         varCntr = Val(Mid(varMaxVersionNo, 3))
 
-        varScriptErrorMsg = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=C:\EASY BUSINESS MANAGER\ReportDB.mdb"
-        varScriptErrorMsg = varScriptErrorMsg & ";Jet OLEDB:Database Password=;"
+        varConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=C:\EASY BUSINESS MANAGER\ReportDB.mdb"
+        varConnectionString = varConnectionString & ";Jet OLEDB:Database Password=;"
 
 
         Dim ecommand As OleDb.OleDbCommand
         Dim rvar As OleDb.OleDbDataReader
         Dim mconn2 As OleDb.OleDbConnection
-        mconn2 = New OleDb.OleDbConnection(varScriptErrorMsg)
+        mconn2 = New OleDb.OleDbConnection(varConnectionString)
         mconn2.Open()
         Dim varFilePath As String
         For p = 1 To ListBox1.Items.Count
-            varScriptErrorMsg = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & fldrpath & "\"
-            varScriptErrorMsg = varScriptErrorMsg & ListBox1.Items.Item(p - 1)
-            varScriptErrorMsg = varScriptErrorMsg & ";Jet OLEDB:Database Password=YOUR_DB_PASSWORD;"
+            varConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & fldrpath & "\"
+            varConnectionString = varConnectionString & ListBox1.Items.Item(p - 1)
+            varConnectionString = varConnectionString & ";Jet OLEDB:Database Password=YOUR_DB_PASSWORD;"
 
             Dim mconn As OleDb.OleDbConnection
-            mconn = New OleDb.OleDbConnection(varScriptErrorMsg)
+            mconn = New OleDb.OleDbConnection(varConnectionString)
             mconn.Open()
             Dim tblexist As Boolean
 
