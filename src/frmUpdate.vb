@@ -4,7 +4,7 @@ Public Class frmUpdate
 
         Dim varSql As String
         Dim varscript1 As String
-        Dim rUpdatescript, varUpdate As UpdateParameter
+        Dim varUpdate As UpdateParameter
 
         Dim fso As New Scripting.FileSystemObject
 
@@ -14,8 +14,7 @@ Public Class frmUpdate
         Dim p1 As Short = 1
         Do While Not EOF(1)
 
-            FileGet(1, rUpdatescript, p1)
-            varUpdate = rUpdatescript
+            FileGet(1, varUpdate, p1)
             If varUpdate.Operation = "Create Table" Then
 
 
@@ -59,7 +58,7 @@ Public Class frmUpdate
     Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
         Dim varSql As String
         Dim varscript1 As String
-        Dim rUpdatescript, varUpdate As UpdateParameter
+        Dim varUpdate As UpdateParameter
 
         Dim fso As New Scripting.FileSystemObject
 
@@ -132,8 +131,7 @@ Public Class frmUpdate
                                     Do While Not EOF(1)
                                         p1 = p1 + 1
 
-                                        FileGet(1, rUpdatescript, p1)
-                                        varUpdate = rUpdatescript
+                                        FileGet(1, varUpdate, p1)
 
                                     Loop
                                     FileClose(1)
@@ -145,8 +143,7 @@ Public Class frmUpdate
 
                                     For i = 1 To p1
 
-                                        FileGet(1, rUpdatescript, i)
-                                        varUpdate = rUpdatescript
+                                        FileGet(1, varUpdate, i)
                                         If varUpdate.Operation = "Create Table" Then
 
                                             tblexist = DoesTableExist(varUpdate.parameter1, mconn.ConnectionString)
