@@ -24,11 +24,7 @@ Public Class frmUpdateOnline
             End If
             varLineNumber = varLineNumber + 1
         Loop
-        Dim varclosefilenumber(0) As Integer
-
-        varclosefilenumber(0) = 1
-
-        FileClose(varclosefilenumber)
+        FileClose(1)
 
         varScriptErrorMsg = ""
         Return True
