@@ -49,22 +49,22 @@ Public Class CreateUpdateScript
         Con = New OleDbConnection(ConStr)
         Con.Open()
         Dim Count As Integer
-        Dim RstrUSERS As OleDbDataReader
-        Dim CmdStrUSERS As OleDbCommand
-        Dim strSQLUSERS As String
+        Dim RstrStructure As OleDbDataReader
+        Dim CmdStructure As OleDbCommand
+        Dim strSQLStructure As String
         Count = 1
         ' The version is joined into the SQL as a plain integer, so only tables recorded for this
         ' version are selected.
-        strSQLUSERS = "Select * From TablesMaster Where version=" & varversionno
-        CmdStrUSERS = New OleDbCommand(strSQLUSERS, Con)
-        RstrUSERS = CmdStrUSERS.ExecuteReader
-        While RstrUSERS.Read
+        strSQLStructure = "Select * From TablesMaster Where version=" & varversionno
+        CmdStructure = New OleDbCommand(strSQLStructure, Con)
+        RstrStructure = CmdStructure.ExecuteReader
+        While RstrStructure.Read
             ' Count carries over from the tables loop into the fields loop, so one numbering runs
             ' across the whole file.
             varrec.srno = Count
             varrec.Operation = "Create Table"
-            varrec.parameter1 = RstrUSERS.Item("TableName").ToString
-            varrec.parameter2 = RstrUSERS.Item("Parameter1").ToString
+            varrec.parameter1 = RstrStructure.Item("TableName").ToString
+            varrec.parameter2 = RstrStructure.Item("Parameter1").ToString
             varrec.parameter3 = " "
             FilePut(1, varrec, Count)
             ' The title bar shows progress, and DoEvents keeps the form responsive during long
@@ -73,24 +73,24 @@ Public Class CreateUpdateScript
             Me.Text = Count
             Count = Count + 1
         End While
-        RstrUSERS.Close()
-        CmdStrUSERS.Dispose()
-        strSQLUSERS = "Select * From FieldsMaster where version=" & varversionno & " Order By SrNo"
-        CmdStrUSERS = New OleDbCommand(strSQLUSERS, Con)
-        RstrUSERS = CmdStrUSERS.ExecuteReader
-        While RstrUSERS.Read
+        RstrStructure.Close()
+        CmdStructure.Dispose()
+        strSQLStructure = "Select * From FieldsMaster where version=" & varversionno & " Order By SrNo"
+        CmdStructure = New OleDbCommand(strSQLStructure, Con)
+        RstrStructure = CmdStructure.ExecuteReader
+        While RstrStructure.Read
             varrec.srno = Count
             varrec.Operation = "Alter Table"
-            varrec.parameter1 = RstrUSERS.Item("TableName").ToString
-            varrec.parameter2 = RstrUSERS.Item("FieldName").ToString
-            varrec.parameter3 = RstrUSERS.Item("FieldDataType").ToString
+            varrec.parameter1 = RstrStructure.Item("TableName").ToString
+            varrec.parameter2 = RstrStructure.Item("FieldName").ToString
+            varrec.parameter3 = RstrStructure.Item("FieldDataType").ToString
             FilePut(1, varrec, Count)
             System.Windows.Forms.Application.DoEvents()
             Me.Text = Count
             Count = Count + 1
         End While
-        RstrUSERS.Close()
-        CmdStrUSERS.Dispose()
+        RstrStructure.Close()
+        CmdStructure.Dispose()
 
 
         FileClose(1)
@@ -442,18 +442,18 @@ lblError:
         Con = New OleDbConnection(ConStr)
         Con.Open()
         Dim Count As Integer
-        Dim RstrUSERS As OleDbDataReader
-        Dim CmdStrUSERS As OleDbCommand
-        Dim strSQLUSERS As String
+        Dim RstrStructure As OleDbDataReader
+        Dim CmdStructure As OleDbCommand
+        Dim strSQLStructure As String
         ' Pre-scripts come first so they run ahead of any table change.
-        strSQLUSERS = "Select * From PreScriptMaster order by ScriptName"
-        CmdStrUSERS = New OleDbCommand(strSQLUSERS, Con)
-        RstrUSERS = CmdStrUSERS.ExecuteReader
+        strSQLStructure = "Select * From PreScriptMaster order by ScriptName"
+        CmdStructure = New OleDbCommand(strSQLStructure, Con)
+        RstrStructure = CmdStructure.ExecuteReader
         Count = 1
-        While RstrUSERS.Read
+        While RstrStructure.Read
             varrec.srno = Count
             varrec.Operation = "Sql Statement"
-            varrec.parameter1 = RstrUSERS.Item("ScriptName").ToString
+            varrec.parameter1 = RstrStructure.Item("ScriptName").ToString
             varrec.parameter2 = " "
             varrec.parameter3 = " "
             FilePut(1, varrec, Count)
@@ -461,60 +461,60 @@ lblError:
             Me.Text = Count
             Count = Count + 1
         End While
-        RstrUSERS.Close()
-        CmdStrUSERS.Dispose()
+        RstrStructure.Close()
+        CmdStructure.Dispose()
 
-        strSQLUSERS = "Select * From TablesMaster"
-        CmdStrUSERS = New OleDbCommand(strSQLUSERS, Con)
-        RstrUSERS = CmdStrUSERS.ExecuteReader
-        While RstrUSERS.Read
+        strSQLStructure = "Select * From TablesMaster"
+        CmdStructure = New OleDbCommand(strSQLStructure, Con)
+        RstrStructure = CmdStructure.ExecuteReader
+        While RstrStructure.Read
             varrec.srno = Count
             varrec.Operation = "Create Table"
-            varrec.parameter1 = RstrUSERS.Item("TableName").ToString
-            varrec.parameter2 = RstrUSERS.Item("Parameter1").ToString
+            varrec.parameter1 = RstrStructure.Item("TableName").ToString
+            varrec.parameter2 = RstrStructure.Item("Parameter1").ToString
             varrec.parameter3 = " "
             FilePut(1, varrec, Count)
             System.Windows.Forms.Application.DoEvents()
             Me.Text = Count
             Count = Count + 1
         End While
-        RstrUSERS.Close()
-        CmdStrUSERS.Dispose()
-        strSQLUSERS = "Select * From FieldsMaster order By  SrNo"
-        CmdStrUSERS = New OleDbCommand(strSQLUSERS, Con)
-        RstrUSERS = CmdStrUSERS.ExecuteReader
-        While RstrUSERS.Read
+        RstrStructure.Close()
+        CmdStructure.Dispose()
+        strSQLStructure = "Select * From FieldsMaster order By  SrNo"
+        CmdStructure = New OleDbCommand(strSQLStructure, Con)
+        RstrStructure = CmdStructure.ExecuteReader
+        While RstrStructure.Read
             varrec.srno = Count
             varrec.Operation = "Alter Table"
-            varrec.parameter1 = RstrUSERS.Item("TableName").ToString
-            varrec.parameter2 = RstrUSERS.Item("FieldName").ToString
-            varrec.parameter3 = RstrUSERS.Item("FieldDataType").ToString
+            varrec.parameter1 = RstrStructure.Item("TableName").ToString
+            varrec.parameter2 = RstrStructure.Item("FieldName").ToString
+            varrec.parameter3 = RstrStructure.Item("FieldDataType").ToString
             FilePut(1, varrec, Count)
             System.Windows.Forms.Application.DoEvents()
             Me.Text = Count
             Count = Count + 1
         End While
-        RstrUSERS.Close()
-        CmdStrUSERS.Dispose()
+        RstrStructure.Close()
+        CmdStructure.Dispose()
 
         '''''''''''''''''''sql statements   post
-        strSQLUSERS = "Select * From PostScriptMaster order by ScriptName"
-        CmdStrUSERS = New OleDbCommand(strSQLUSERS, Con)
-        RstrUSERS = CmdStrUSERS.ExecuteReader
+        strSQLStructure = "Select * From PostScriptMaster order by ScriptName"
+        CmdStructure = New OleDbCommand(strSQLStructure, Con)
+        RstrStructure = CmdStructure.ExecuteReader
         Dim varstring As String
         Dim fst, lst, LenOfStr As Int16
-        While RstrUSERS.Read
+        While RstrStructure.Read
             If Count = 2763 Then
                 MsgBox(Count)
             End If
             ' Rows with an empty ScriptName write nothing and leave Count unchanged, so the record
             ' numbers stay gapless.
-            If RstrUSERS.Item("ScriptName").ToString = "" Then
+            If RstrStructure.Item("ScriptName").ToString = "" Then
             Else
 
                 varrec.srno = Count
                 varrec.Operation = "Sql Statement"
-                varstring = RstrUSERS.Item("ScriptName").ToString
+                varstring = RstrStructure.Item("ScriptName").ToString
                 LenOfStr = Len(varstring)
                 ' The text is split into three parts so it fits the three parameter fields, and
                 ' the last part takes the remainder. For a length of 10, fst is 3 and lst is 6:
@@ -533,8 +533,8 @@ lblError:
                 Count = Count + 1
             End If
         End While
-        RstrUSERS.Close()
-        CmdStrUSERS.Dispose()
+        RstrStructure.Close()
+        CmdStructure.Dispose()
 
 
         ' The files list reuses file number 1, so the script file must be closed before it is
@@ -544,24 +544,24 @@ lblError:
         FileOpen(1, Filesfilename, OpenMode.Random)
 
 
-        strSQLUSERS = "Select * From PostScriptMaster"
-        CmdStrUSERS = New OleDbCommand(strSQLUSERS, Con)
-        RstrUSERS = CmdStrUSERS.ExecuteReader
+        strSQLStructure = "Select * From PostScriptMaster"
+        CmdStructure = New OleDbCommand(strSQLStructure, Con)
+        RstrStructure = CmdStructure.ExecuteReader
         ' The files list is a separate random file, so its numbering starts again at 1.
         Count = 1
-        While RstrUSERS.Read
+        While RstrStructure.Read
             varrec.srno = Count
             varrec.Operation = "Update Files"
-            varrec.parameter1 = RstrUSERS.Item("SourcePath").ToString
-            varrec.parameter2 = RstrUSERS.Item("DestinationPath").ToString
+            varrec.parameter1 = RstrStructure.Item("SourcePath").ToString
+            varrec.parameter2 = RstrStructure.Item("DestinationPath").ToString
             varrec.parameter3 = " "
             FilePut(1, varrec, Count)
             System.Windows.Forms.Application.DoEvents()
             Me.Text = Count
             Count = Count + 1
         End While
-        RstrUSERS.Close()
-        CmdStrUSERS.Dispose()
+        RstrStructure.Close()
+        CmdStructure.Dispose()
 
 
         ' CreateCurrentVersionScriptOnly also opens file number 1, so it must run only after this
