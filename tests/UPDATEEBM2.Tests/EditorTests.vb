@@ -1,7 +1,7 @@
 Imports System.IO
 Imports UPDATEEBM2
 
-' The script editor's jobs, E1-E8, run through the editor that frmUpdate's "UPdateScript" button
+' The script editor's jobs run through the editor that frmUpdate's "UPdateScript" button
 ' opens, by its controls' events and buttons.
 Public Class EditorTests
     Inherits Scratch
@@ -39,7 +39,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub E1_E2_EditorListsVersionsAndShowsTheChosenScript()
+    Public Sub EditorListsVersionsAndShowsTheChosenScript()
         Directory.CreateDirectory(Make(Path.Combine("UpdateInfo", "2.146")))
         WriteScript(Script, {"Create Table", "Customers", "(ID int)", " "}, {"Alter Table", "ItemMaster", "Remarks", "varchar(50)"})
         Run(Sub()
@@ -52,7 +52,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub E3_AddAppendsAtTheNextFreeSerial()
+    Public Sub AddAppendsAtTheNextFreeSerial()
         WriteSteps(2)
         Run(Sub()
                 Dim editor As CreateUpdateScript = OpenVersion()
@@ -67,7 +67,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub E4_SerialLoadsAStepThatAddWritesBack()
+    Public Sub SerialLoadsAStepThatAddWritesBack()
         WriteSteps(3)
         Run(Sub()
                 Dim editor As CreateUpdateScript = OpenVersion()
@@ -85,7 +85,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub E5_F8DeletesTheStepAndRenumbers()
+    Public Sub F8DeletesTheStepAndRenumbers()
         WriteSteps(4)
         Dim messages As List(Of String) = Run(
             Sub()
@@ -103,7 +103,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub E6_LeavingOperationOnAlterTableFillsTheTables()
+    Public Sub LeavingOperationOnAlterTableFillsTheTables()
         Run(Sub()
                 Dim editor As CreateUpdateScript = OpenVersion()
                 editor.cmbOperation.Text = "Alter Table"
@@ -115,7 +115,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub E7_LeavingANewVersionNameMakesItsFolder()
+    Public Sub LeavingANewVersionNameMakesItsFolder()
         Dim created As String = Make(Path.Combine("UpdateInfo", "2.148"))
         Run(Sub()
                 Dim editor As CreateUpdateScript = OpenEditor()
@@ -126,7 +126,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub E8_CreateFromStructureDatabaseWritesTheThreeScripts()
+    Public Sub CreateFromStructureDatabaseWritesTheThreeScripts()
         Dim longScript As String = "Update ItemMaster Set Remarks='checked' Where ID>0"
         Dim database As String = Make(Path.Combine("Structure DB", "StructureDB.mdb"))
         MakeDatabase(database, File.ReadAllText(Path.Combine(AppDir, "Structure DB", "StructureDB.sql")),
@@ -157,7 +157,7 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub E8_AFailedRebuildShowsTheError()
+    Public Sub AFailedRebuildShowsTheError()
         Dim database As String = Make(Path.Combine("Structure DB", "StructureDB.mdb"))
         Dim rebuild As Action = Sub() OpenVersion().BtnCreateFromDB.PerformClick()
         ' No structure database: the rebuild stops at once with the error.

@@ -2,7 +2,7 @@ Imports System.IO
 Imports Microsoft.Win32
 Imports UPDATEEBM2
 
-' The update jobs, U1-U8, run through the forms as the program shows them. The report database
+' The update jobs run through the forms as the program shows them. The report database
 ' sits at Module1's fixed path, which the stand-in maps to /EASY BUSINESS MANAGER/ReportDB.mdb.
 Public Class WizardTests
     Inherits Scratch
@@ -53,7 +53,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub U1_WizardListsTheDatabasesBesideTheProgram()
+    Public Sub WizardListsTheDatabasesBesideTheProgram()
         MakeDatabase(Make("One.mdb"))
         MakeDatabase(Make("Two.mdb"))
         Run(Sub()
@@ -69,7 +69,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub U2_ChosenFolderReplacesBothLists()
+    Public Sub ChosenFolderReplacesBothLists()
         MakeDatabase(Make("One.mdb"))
         Dim folder As String = Make("Chosen")
         Directory.CreateDirectory(folder)
@@ -90,7 +90,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub U3_CompleteUpdateRunsTheScriptOnEachDatabase()
+    Public Sub CompleteUpdateRunsTheScriptOnEachDatabase()
         Dim databases As String() = {MainDatabase("One.mdb"), MainDatabase("Two.mdb")}
         MakeReportDatabase()
         MakeUpdate("UpdateScript.text", "Update")
@@ -119,7 +119,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub U4_VersionUpdateRunsTheVersionScript()
+    Public Sub VersionUpdateRunsTheVersionScript()
         Dim database As String = MainDatabase("One.mdb")
         MakeReportDatabase()
         WriteScript(Make("Script2.147.Text"), Steps(0))
@@ -136,7 +136,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub U5_UpdatedDatabaseIsSkippedOnNoAndReverifiedOnYes()
+    Public Sub UpdatedDatabaseIsSkippedOnNoAndReverifiedOnYes()
         Dim database As String = MainDatabase("One.mdb")
         Query(database, "Create Table versioninfo(Companyid int,MajorVersionNo smallint,MinorVersionNO smallint)")
         Query(database, "Insert into versioninfo Values(0,2,147)")
@@ -155,7 +155,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub U6_MissingReportDatabaseStopsTheUpdateWithTheError()
+    Public Sub MissingReportDatabaseStopsTheUpdateWithTheError()
         Assert.False(File.Exists(ReportDb))
         Dim database As String = MainDatabase("One.mdb")
         WriteScript(Make("UpdateScript.text"), Steps(0))
@@ -173,7 +173,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub U7_NewUpdateFormUpdatesAndCopiesTheProgramFromFiles()
+    Public Sub NewUpdateFormUpdatesAndCopiesTheProgramFromFiles()
         Dim database As String = MainDatabase("One.mdb")
         MakeReportDatabase()
         MakeUpdate("UpdateScript.text", "Files")
@@ -191,7 +191,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub U8_UpdateFormRunsNewUpdateAndAutoUpdate()
+    Public Sub UpdateFormRunsNewUpdateAndAutoUpdate()
         Dim database As String = MainDatabase("One.mdb")
         MakeReportDatabase()
         WriteScript(Make("UpdateScript.text"), Steps)
@@ -223,7 +223,7 @@ Public Class WizardTests
 
     ' A check that cannot be made fails the update, rather than answering "missing".
     <Fact>
-    Public Sub U3_ExistenceChecksThatFailAreNotAnsweredNo()
+    Public Sub ExistenceChecksThatFailAreNotAnsweredNo()
         Dim database As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & MainDatabase("One.mdb")
         Assert.ThrowsAny(Of Exception)(Function() Module1.DoesFieldExist("NoSuchTable", "ID", database))
         Assert.ThrowsAny(Of Exception)(Function() Module1.DoesTableExist("ItemMaster", database.Replace("One.mdb", "Missing.mdb")))
